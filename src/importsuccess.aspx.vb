@@ -1,0 +1,5 @@
+Partial Public Class hosts_hosts_importsuccess
+    Inherits BasePage
+
+
+End Class
