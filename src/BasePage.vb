@@ -1,0 +1,4 @@
+Public Class BasePage
+    Inherits System.Web.UI.Page
+
+End Class
