@@ -10,7 +10,7 @@ Namespace ASP
         Inherits Global.hosts_hosts_importsuccess
 
         Private Shared initialized As Boolean
-        Private Shared fileDependencies As Object
+        Private Shared wrappedFileDependencies As Object
 
         <DebuggerNonUserCode()>
         Public Sub New()
@@ -21,7 +21,7 @@ Namespace ASP
                 Dim dependencies As String() = New String(1) {}
                 dependencies(0) = "~/hosts/hosts/importsuccess.aspx"
                 dependencies(1) = "~/hosts/hosts/importsuccess.aspx.vb"
-                fileDependencies = GetWrappedFileDependencies(dependencies)
+                wrappedFileDependencies = GetWrappedFileDependencies(dependencies)
                 initialized = True
             End If
             ' Applied on every construction of the page. ScriptTimeout is measured in seconds.
@@ -311,7 +311,7 @@ Namespace ASP
         Protected Overrides Sub FrameworkInitialize()
             MyBase.FrameworkInitialize()
             BuildControlTree(Me)
-            AddWrappedFileDependencies(fileDependencies)
+            AddWrappedFileDependencies(wrappedFileDependencies)
             ' Marks the request collections for validation, which runs when they are read. The
             ' Successes read during rendering is therefore checked, and markup-like input raises
             ' an exception instead of reaching the page.
