@@ -220,12 +220,8 @@ Namespace ASP
             Dim codeBlock As Telerik.Web.UI.RadCodeBlock
             Dim tableEnd As LiteralControl
             Dim parser As IParserAccessor
-            ' A separate Unit is built for Height so the two properties are set independently;
-            ' both are 100 percent.
-            Dim size As Unit = New Unit(100.0R, UnitType.Percentage)
-            panel.Width = size
-            size = New Unit(100.0R, UnitType.Percentage)
-            panel.Height = size
+            panel.Width = New Unit(100.0R, UnitType.Percentage)
+            panel.Height = New Unit(100.0R, UnitType.Percentage)
             panel.CssClass = "mainPanel"
             innerStart = BuildInnerContainerStart()
             parser = panel
