@@ -40,8 +40,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function BuildDocumentStart() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & vbCrLf & "<!DOCTYPE html>" & vbCrLf & vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf)
-            Return literal
+            Return New LiteralControl(vbCrLf & vbCrLf & "<!DOCTYPE html>" & vbCrLf & vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf)
         End Function
 
         <DebuggerNonUserCode()>
@@ -57,14 +56,12 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function BuildScriptIncludes() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "<script type=""text/javascript"" src=""/App_JScript/jquery-3.4.1.min.js""></script>" & vbCrLf & "<script type=""text/javascript"" src=""/App_JScript/cs_library-8692.min.js""></script>" & vbCrLf)
-            Return literal
+            Return New LiteralControl(vbCrLf & "<script type=""text/javascript"" src=""/App_JScript/jquery-3.4.1.min.js""></script>" & vbCrLf & "<script type=""text/javascript"" src=""/App_JScript/cs_library-8692.min.js""></script>" & vbCrLf)
         End Function
 
         <DebuggerNonUserCode()>
         Private Function BuildTitle() As HtmlTitle
-            Dim title As New HtmlTitle()
-            Return title
+            Return New HtmlTitle()
         End Function
 
         <DebuggerNonUserCode()>
@@ -101,14 +98,12 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function BuildBodyStart() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "<body>" & vbCrLf & "    ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "<body>" & vbCrLf & "    ")
         End Function
 
         <DebuggerNonUserCode()>
         Private Function BuildFormStart() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "    ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "    ")
         End Function
 
         <DebuggerNonUserCode()>
@@ -123,14 +118,12 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function BuildOuterContainerStart() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "     <div id=""outerPageContainer"" class=""outerPageContainer"" style=""overflow: auto;"">" & vbCrLf & "        ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "     <div id=""outerPageContainer"" class=""outerPageContainer"" style=""overflow: auto;"">" & vbCrLf & "        ")
         End Function
 
         <DebuggerNonUserCode()>
         Private Function BuildInnerContainerStart() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "        <div id=""innerPageContainer"" class=""innerPageContainer"" style=""overflow: visible;"">" & vbCrLf & "            <div id=""paddingContainer"" class=""paddingContainer"">" & vbCrLf & "         <div class=""title"">")
-            Return literal
+            Return New LiteralControl(vbCrLf & "        <div id=""innerPageContainer"" class=""innerPageContainer"" style=""overflow: visible;"">" & vbCrLf & "            <div id=""paddingContainer"" class=""paddingContainer"">" & vbCrLf & "         <div class=""title"">")
         End Function
 
         <DebuggerNonUserCode()>
@@ -148,14 +141,12 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function BuildTitleAndTableStart() As LiteralControl
-            Dim literal As New LiteralControl("&nbsp;Import Successful</div> " & vbCrLf & "    <div class=""line"" style=""width: 180px;""></div>  " & vbCrLf & "        <table border=""0"">" & vbCrLf & "      <tr>" & vbCrLf & "        <td>" & vbCrLf & "        ")
-            Return literal
+            Return New LiteralControl("&nbsp;Import Successful</div> " & vbCrLf & "    <div class=""line"" style=""width: 180px;""></div>  " & vbCrLf & "        <table border=""0"">" & vbCrLf & "      <tr>" & vbCrLf & "        <td>" & vbCrLf & "        ")
         End Function
 
         <DebuggerNonUserCode()>
         Private Function BuildContinueText() As LiteralControl
-            Dim literal As New LiteralControl("Continue")
-            Return literal
+            Return New LiteralControl("Continue")
         End Function
 
         <DebuggerNonUserCode()>
@@ -204,8 +195,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function BuildTableEnd() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "        <br /></td>" & vbCrLf & "      </tr>" & vbCrLf & "      </table>" & vbCrLf & "      </div>" & vbCrLf & "            </div>" & vbCrLf & "        ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "        <br /></td>" & vbCrLf & "      </tr>" & vbCrLf & "      </table>" & vbCrLf & "      </div>" & vbCrLf & "            </div>" & vbCrLf & "        ")
         End Function
 
         <DebuggerNonUserCode()>
@@ -242,8 +232,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function BuildOuterContainerEnd() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "     </div>" & vbCrLf & "    ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "     </div>" & vbCrLf & "    ")
         End Function
 
         <DebuggerNonUserCode()>
@@ -273,8 +262,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function BuildDocumentEnd() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf)
-            Return literal
+            Return New LiteralControl(vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf)
         End Function
 
         <DebuggerNonUserCode()>
